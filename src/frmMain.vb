@@ -235,6 +235,18 @@ Partial Friend Class frmMain
 		End If
 	End Sub
 
+	'------------------------------------------------------------------------------
+	' @@Description: Draws a line from tail to head and an arrow head of the given size at head
+	'------------------------------------------------------
+	Private Sub DrawArrow(ByVal graphicsObj As Graphics, ByVal pen As Pen, ByVal ptTail As Point, ByVal ptHead As Point, ByVal intSize As Integer)
+		Dim dblAngle As Double = Math.Atan2(ptHead.Y - ptTail.Y, ptHead.X - ptTail.X)
+		Dim arrHead() As Point = {ptHead, _
+			New Point(ptHead.X - intSize * Math.Cos(dblAngle - Math.PI / 6), ptHead.Y - intSize * Math.Sin(dblAngle - Math.PI / 6)), _
+			New Point(ptHead.X - intSize * Math.Cos(dblAngle + Math.PI / 6), ptHead.Y - intSize * Math.Sin(dblAngle + Math.PI / 6))}
+		graphicsObj.DrawLine(pen, ptTail, ptHead)
+		graphicsObj.FillPolygon(New SolidBrush(pen.Color), arrHead)
+	End Sub
+
 	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 		If frmConfig.chbFollowMouse.Checked Then
 			' The marker stops following while Shift is held, so the pointer can move away to
