@@ -85,7 +85,7 @@ Module Helpers
 	End Function
 
 	Function StartBundle(ByVal args As String) As Process
-		Return Process.Start(New ProcessStartInfo(Bundle, args) With {.UseShellExecute = False})
+		Return Process.Start(New ProcessStartInfo(Bundle, args) With {.UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(Bundle)})
 	End Function
 
 	Sub EndBundles()
