@@ -49,6 +49,11 @@ Module Helpers
 		Return Run("xdotool", args)
 	End Function
 
+	' Drags with the left button from (x, y) to 40 px right and 30 px down, in two steps.
+	Sub DragBy40And30(ByVal x As Integer, ByVal y As Integer)
+		Xdo("mousemove " & x & " " & y & " mousedown 1 sleep 0.1 mousemove " & x + 20 & " " & y + 10 & " sleep 0.1 mousemove " & x + 40 & " " & y + 30 & " sleep 0.1 mouseup 1")
+	End Sub
+
 	Function Grab(ByVal area As Rectangle) As Bitmap
 		Dim bmp As New Bitmap(area.Width, area.Height)
 		Using g As Graphics = Graphics.FromImage(bmp)

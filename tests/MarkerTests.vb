@@ -65,7 +65,7 @@ Public Class MarkerTests
 		OnNewThread(Sub()
 			Dim marker As MouseFinder.frmMain = ShowMarker()
 			Dim start As Point = marker.Location
-			Xdo("mousemove " & start.X + 5 & " " & start.Y + 5 & " mousedown 1 sleep 0.1 mousemove " & start.X + 25 & " " & start.Y + 15 & " sleep 0.1 mousemove " & start.X + 45 & " " & start.Y + 35 & " sleep 0.1 mouseup 1")
+			DragBy40And30(start.X + 5, start.Y + 5)
 			Pump(300)
 			Assert.Equal(New Point(start.X + 40, start.Y + 30), marker.Location)
 		End Sub)
@@ -81,7 +81,7 @@ Public Class MarkerTests
 			Pump(300)
 			Assert.True(config.Visible)
 			Assert.Equal(marker.Location, config.Location)
-			Xdo("mousemove " & config.Left + 100 & " " & config.Top + 8 & " mousedown 1 sleep 0.1 mousemove " & config.Left + 120 & " " & config.Top + 18 & " sleep 0.1 mousemove " & config.Left + 140 & " " & config.Top + 38 & " sleep 0.1 mouseup 1")
+			DragBy40And30(config.Left + 100, config.Top + 8)
 			Pump(300)
 			Assert.Equal(config.Location, marker.Location)
 			Xdo("search --onlyvisible --name ^MouseFinder$ windowraise mousemove " & marker.Left + 5 & " " & marker.Top + 5 & " click 3")
