@@ -23,4 +23,19 @@ Partial Friend Class frmConfig
 	Private Sub cmdCloseAll_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCloseAll.Click
 		RaiseEvent evCloseAll()
 	End Sub
+
+	'- Enter in tbMousePos moves the mouse pointer to the position typed there as "x,y"
+	Private Sub tbMousePos_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles tbMousePos.KeyDown
+		If eventArgs.KeyCode <> System.Windows.Forms.Keys.Return Then Exit Sub
+		Dim arrPos() As String = tbMousePos.Text.Split(","c)
+		Dim intX As Integer
+		Dim intY As Integer
+		If arrPos.Length = 2 AndAlso Integer.TryParse(arrPos(0), intX) AndAlso Integer.TryParse(arrPos(1), intY) Then
+			System.Windows.Forms.Cursor.Position = New Point(intX, intY)
+		ElseIf Language = "de" Then
+			MsgBox("Bitte geben Sie die Mausposition als zwei ganze Zahlen x,y ein, z.B. 300,200!")
+		Else
+			MsgBox("Please enter the mouse position as two whole numbers x,y, e.g. 300,200!")
+		End If
+	End Sub
 End Class

@@ -99,7 +99,7 @@ Partial Friend Class frmMain
 		m_bFocus = False
 	End Sub
 
-	Private Sub frmMain_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+	Private Sub frmMain_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 		Dim KeyCode As System.Windows.Forms.Keys = eventArgs.KeyCode
 
 		Select Case KeyCode

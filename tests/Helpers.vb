@@ -89,8 +89,23 @@ Module Helpers
 		Return Xdo("search --onlyvisible --name ^MouseFinder$ getwindowgeometry %@").Replace(vbLf & "  Geometry:", "")
 	End Function
 
+	' The text of the open message box, which Mono's box copies with Ctrl+C.
+	Function MessageText() As String
+		Assert.True(WaitFor(Function() Xdo("search --onlyvisible --name ^OK$").Length > 0))
+		Xdo("search --onlyvisible --name ^OK$ mousemove --window %1 2 2 key ctrl+c")
+		Return Run("xclip", "-o -selection clipboard")
+	End Function
+
 	Function StartBundle(ByVal args As String) As Process
 		Return Process.Start(New ProcessStartInfo(Bundle, args) With {.UseShellExecute = False, .WorkingDirectory = IO.Path.GetDirectoryName(Bundle)})
+	End Function
+
+	' Starts the built program with its marker at 300,300 and waits until the marker shows.
+	Function StartMarker(ByVal args As String) As Process
+		Dim p As Process = StartBundle("x=300 y=300 " & args)
+		Assert.True(WaitFor(Function() Windows().Contains("Position: 300,300")))
+		Pump(300)
+		Return p
 	End Function
 
 	Sub EndBundles()

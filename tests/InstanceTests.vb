@@ -9,9 +9,7 @@ Public Class InstanceTests
 			Assert.True(IsColor(LightYellow, Grab(New Rectangle(100, 120, 48, 40)).GetPixel(2, 1)))
 			EndBundles()
 			StartBundle("x=99999999999")
-			Assert.True(WaitFor(Function() Xdo("search --onlyvisible --name ^OK$").Length > 0))
-			Xdo("search --onlyvisible --name ^OK$ mousemove --window %1 2 2 key ctrl+c")
-			Assert.Contains("Invalid command line parameter values", Run("xclip", "-o -selection clipboard"))
+			Assert.Contains("Invalid command line parameter values", MessageText())
 		Finally
 			EndBundles()
 		End Try
