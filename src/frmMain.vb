@@ -273,7 +273,23 @@ Partial Friend Class frmMain
 		Me.Invalidate()
 	End Sub
 	Private Sub LanguageHandler()
+		Select Case frmConfig.Language
+			Case "de"
+				frmConfig.Text = "MouseFinder Einstellungen"
+				frmConfig.chbDisplayText.Text = "Text anzeigen"
+				frmConfig.chbFollowMouse.Text = "Der Maus folgen"
+				frmConfig.lblMousePos.Text = "Mausposition (x,y):"
+				frmConfig.cmdCloseAll.Text = "Alle beenden"
+				ToolTip1.SetToolTip(Me, "F1: Hilfe")
 
+			Case Else
+				frmConfig.Text = "MouseFinder Settings"
+				frmConfig.chbDisplayText.Text = "Display text"
+				frmConfig.chbFollowMouse.Text = "Follow mouse"
+				frmConfig.lblMousePos.Text = "Mouse position (x,y):"
+				frmConfig.cmdCloseAll.Text = "Close all"
+				ToolTip1.SetToolTip(Me, "F1: help")
+		End Select
 	End Sub
 
 	Private Sub CloseAllHandler()

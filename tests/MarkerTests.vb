@@ -100,4 +100,23 @@ Public Class MarkerTests
 			Assert.Equal(New Point(301, 201), marker.Location)
 		End Sub)
 	End Sub
+
+	<Fact>
+	Public Sub FlagButtonsTurnTheSettingsAndTooltipGermanAndBackToEnglish()
+		OnNewThread(Sub()
+			Dim marker As MouseFinder.frmMain = ShowMarker()
+			Dim config As MouseFinder.frmConfig = MouseFinder.My.MyProject.Forms.frmConfig
+			Dim texts As Func(Of String) = Function() String.Join("|", config.Text, config.chbDisplayText.Text, config.chbFollowMouse.Text, config.lblMousePos.Text, config.cmdCloseAll.Text, marker.ToolTip1.GetToolTip(marker))
+			Xdo("mousemove " & marker.Left + 5 & " " & marker.Top + 5 & " click 3")
+			Pump(300)
+			Dim flag As Point = config.cmdGerman.PointToScreen(New Point(10, 10))
+			Xdo("mousemove " & flag.X & " " & flag.Y & " click 1")
+			Pump(300)
+			Assert.Equal("MouseFinder Einstellungen|Text anzeigen|Der Maus folgen|Mausposition (x,y):|Alle beenden|F1: Hilfe", texts())
+			flag = config.cmdEnglish.PointToScreen(New Point(10, 10))
+			Xdo("mousemove " & flag.X & " " & flag.Y & " click 1")
+			Pump(300)
+			Assert.Equal("MouseFinder Settings|Display text|Follow mouse|Mouse position (x,y):|Close all|F1: help", texts())
+		End Sub)
+	End Sub
 End Class
