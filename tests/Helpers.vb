@@ -84,6 +84,17 @@ Module Helpers
 		Return False
 	End Function
 
+	' Waits until a visible window whose name matches the pattern shows.
+	Function Shows(ByVal pattern As String) As Boolean
+		Return WaitFor(Function() Xdo("search --onlyvisible --name """ & pattern & """").Length > 0)
+	End Function
+
+	' Clicks the mouse button 5 px inside the control's top-left corner.
+	Sub ClickOn(ByVal control As Control, ByVal button As Integer)
+		Dim place As Point = control.PointToScreen(New Point(5, 5))
+		Xdo("mousemove " & place.X & " " & place.Y & " click " & button)
+	End Sub
+
 	' The visible markers and message boxes of started instances, as xdotool prints their places.
 	Function Windows() As String
 		Return Xdo("search --onlyvisible --name ^MouseFinder$ getwindowgeometry %@").Replace(vbLf & "  Geometry:", "")
@@ -91,7 +102,7 @@ Module Helpers
 
 	' The text of the open message box, which Mono's box copies with Ctrl+C.
 	Function MessageText() As String
-		Assert.True(WaitFor(Function() Xdo("search --onlyvisible --name ^OK$").Length > 0))
+		Assert.True(Shows("^OK$"))
 		Xdo("search --onlyvisible --name ^OK$ mousemove --window %1 2 2 key ctrl+c")
 		Return Run("xclip", "-o -selection clipboard")
 	End Function

@@ -37,7 +37,7 @@ Public Class InstanceTests
 			StartBundle("x=600 y=500")
 			Assert.True(WaitFor(Function() Windows().Contains("Position: 600,500 (screen: 0) 32x32") AndAlso Windows().Contains("Position: 100,100 (screen: 0) 32x32")))
 			Xdo("mousemove 110 110 click 3")
-			Assert.True(WaitFor(Function() Xdo("search --onlyvisible --name ""^Close all$""").Length > 0))
+			Assert.True(Shows("^Close all$"))
 			Xdo("search --onlyvisible --name ""^Close all$"" mousemove --window %1 5 5 click 1")
 			Assert.True(WaitFor(Function() Process.GetProcessesByName("MouseFinder").Length = 0))
 		Finally
