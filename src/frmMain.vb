@@ -201,7 +201,7 @@ Partial Friend Class frmMain
 			End If
 		End If
 		Call graphicsObj.Clear(Me.BackColor)
-		graphicsObj.DrawRectangle(New System.Drawing.Pen(System.Drawing.Brushes.Black, 1), 0, 0, intW - 1, intH - 1)
+		graphicsObj.DrawRectangle(System.Drawing.Pens.Black, 0, 0, intW - 1, intH - 1)
 
 		ptScreen = New Point(intW / 2, intH / 2)
 
@@ -217,7 +217,9 @@ Partial Friend Class frmMain
 			' tail at (2,16).
 			ptRel = New Point(ptScreen.X + (ptScreen.X * 0.9) * (System.Windows.Forms.Cursor.Position.X - ptRel2.X) / sngTemp, ptScreen.Y + (ptScreen.Y * 0.9) * (System.Windows.Forms.Cursor.Position.Y - ptRel2.Y) / sngTemp)
 			' For a 32-pixel marker, the pen is 4 wide and the arrow size is 8.
-			DrawArrow(graphicsObj, New System.Drawing.Pen(Me.ForeColor, CInt(intW / 8)), New Point(2 * ptScreen.X - ptRel.X, 2 * ptScreen.Y - ptRel.Y), ptRel, CInt(intW / 4))
+			Using pen As New System.Drawing.Pen(Me.ForeColor, CInt(intW / 8))
+				DrawArrow(graphicsObj, pen, New Point(2 * ptScreen.X - ptRel.X, 2 * ptScreen.Y - ptRel.Y), ptRel, CInt(intW / 4))
+			End Using
 		End If
 		Dim fnt As System.Drawing.Font = New System.Drawing.Font(cnstFontName, CInt(intW / 3.5), FontStyle.Bold)
 		If sbShiftDown Then
@@ -233,6 +235,7 @@ Partial Friend Class frmMain
 
 			graphicsObj.DrawString(CStr(System.Windows.Forms.Cursor.Position.Y).PadLeft(4, " "), fnt, System.Drawing.Brushes.Black, _MARGIN_X, intH / 2)
 		End If
+		fnt.Dispose()
 	End Sub
 
 	'------------------------------------------------------------------------------
@@ -244,7 +247,9 @@ Partial Friend Class frmMain
 			New Point(ptHead.X - intSize * Math.Cos(dblAngle - Math.PI / 6), ptHead.Y - intSize * Math.Sin(dblAngle - Math.PI / 6)), _
 			New Point(ptHead.X - intSize * Math.Cos(dblAngle + Math.PI / 6), ptHead.Y - intSize * Math.Sin(dblAngle + Math.PI / 6))}
 		graphicsObj.DrawLine(pen, ptTail, ptHead)
-		graphicsObj.FillPolygon(New SolidBrush(pen.Color), arrHead)
+		Using brush As New SolidBrush(pen.Color)
+			graphicsObj.FillPolygon(brush, arrHead)
+		End Using
 	End Sub
 
 	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
