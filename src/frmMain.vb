@@ -167,10 +167,10 @@ Partial Friend Class frmMain
 		Dim graphicsObj As Graphics = e.Graphics
 		graphicsObj.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
 		' Compute center of pane, and radius.
-		Dim ptScreen As Point
-		Dim ptRel As Point
-		Dim ptRel2 As Point
-		Dim sngTemp As Double
+		Dim ptCenter As Point
+		Dim ptHead As Point
+		Dim ptCenterOnScreen As Point
+		Dim dblDistance As Double
 
 		' Static keeps the Shift state across paints, so the anchor m_x/m_y is taken only on the
 		' first paint after Shift goes down.
@@ -203,22 +203,22 @@ Partial Friend Class frmMain
 		Call graphicsObj.Clear(Me.BackColor)
 		graphicsObj.DrawRectangle(System.Drawing.Pens.Black, 0, 0, intW - 1, intH - 1)
 
-		ptScreen = New Point(intW / 2, intH / 2)
+		ptCenter = New Point(intW / 2, intH / 2)
 
-		ptRel2 = PointToScreen(ptScreen)
-		sngTemp = Math.Sqrt(Math.Pow(System.Windows.Forms.Cursor.Position.X - ptRel2.X, 2) + Math.Pow(System.Windows.Forms.Cursor.Position.Y - ptRel2.Y, 2))
+		ptCenterOnScreen = PointToScreen(ptCenter)
+		dblDistance = Math.Sqrt(Math.Pow(System.Windows.Forms.Cursor.Position.X - ptCenterOnScreen.X, 2) + Math.Pow(System.Windows.Forms.Cursor.Position.Y - ptCenterOnScreen.Y, 2))
 
 		' When the pointer is exactly on the centre the distance is zero. Skipping the arrow here
 		' avoids dividing by zero.
-		If sngTemp > 0 Then
+		If dblDistance > 0 Then
 			' The arrow head sits at 90% of the half-size from the centre, towards the pointer,
 			' and the tail mirrors it through the centre. For a 32x32 marker with the pointer
 			' straight to the right, the centre is (16,16), the head is at about (30,16) and the
 			' tail at (2,16).
-			ptRel = New Point(ptScreen.X + (ptScreen.X * 0.9) * (System.Windows.Forms.Cursor.Position.X - ptRel2.X) / sngTemp, ptScreen.Y + (ptScreen.Y * 0.9) * (System.Windows.Forms.Cursor.Position.Y - ptRel2.Y) / sngTemp)
+			ptHead = New Point(ptCenter.X + (ptCenter.X * 0.9) * (System.Windows.Forms.Cursor.Position.X - ptCenterOnScreen.X) / dblDistance, ptCenter.Y + (ptCenter.Y * 0.9) * (System.Windows.Forms.Cursor.Position.Y - ptCenterOnScreen.Y) / dblDistance)
 			' For a 32-pixel marker, the pen is 4 wide and the arrow size is 8.
 			Using pen As New System.Drawing.Pen(Me.ForeColor, CInt(intW / 8))
-				DrawArrow(graphicsObj, pen, New Point(2 * ptScreen.X - ptRel.X, 2 * ptScreen.Y - ptRel.Y), ptRel, CInt(intW / 4))
+				DrawArrow(graphicsObj, pen, New Point(2 * ptCenter.X - ptHead.X, 2 * ptCenter.Y - ptHead.Y), ptHead, CInt(intW / 4))
 			End Using
 		End If
 		Dim fnt As System.Drawing.Font = New System.Drawing.Font(cnstFontName, CInt(intW / 3.5), FontStyle.Bold)
