@@ -39,10 +39,7 @@ Partial Friend Class frmMain
 
 		Try
 
-			Dim l_strArgs As String = Command()
-			Dim l_strSplitPattern(0) As Char
-			l_strSplitPattern(0) = " "c
-			Dim arrArgs() As String = l_strArgs.Split(l_strSplitPattern)
+			Dim arrArgs() As String = Command().Split(" "c)
 			' By default the marker is centred on the primary screen at 32x32.
 			intX = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width / 2 - Me.Width / 2
 			intY = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height / 2 - Me.Height / 2
@@ -321,14 +318,14 @@ Partial Friend Class frmMain
 				   vbTab & vbTab & "  um Objekte auf dem Bildschirm zu vermessen" & vbCrLf & _
 				   "{Strg}C" & vbTab & vbTab & "  Copy to clipboard: Letztes Messergebnis" & vbCrLf & _
 				   vbTab & vbTab & "  in die Windows-Zwischenablage kopieren" & vbCrLf & _
-				   "{Alt}{F4}" & vbTab & vbTab & "  MouseFinder beenden", MsgBoxStyle.OkOnly, "MouseFinder " & Application.ProductVersion.ToString & " - Hilfe")
+				   "{Alt}{F4}" & vbTab & vbTab & "  MouseFinder beenden", MsgBoxStyle.OkOnly, "MouseFinder " & Application.ProductVersion & " - Hilfe")
 
 			Case Else
 				MsgBox("Left mousebutton" & vbTab & "  Move MouseFinder Icon" & vbCrLf & "Right mousebutton" & vbTab & "  MouseFinder Settings" & vbCrLf & "Double click" & vbTab & "  Start another instance" & vbCrLf & _
 				  "{Shift}" & vbTab & vbTab & "  Display relative mouse coordinates," & vbCrLf & _
 				  vbTab & vbTab & "  in order to measure objects on the screen" & vbCrLf & _
 				  "{Ctrl}C" & vbTab & vbTab & "  Copy last measure to windows clipboard" & vbCrLf & _
-				  "{Alt}{F4}" & vbTab & vbTab & "  Terminate MouseFinder", MsgBoxStyle.OkOnly, "MouseFinder " & Application.ProductVersion.ToString & " - Help")
+				  "{Alt}{F4}" & vbTab & vbTab & "  Terminate MouseFinder", MsgBoxStyle.OkOnly, "MouseFinder " & Application.ProductVersion & " - Help")
 		End Select
 
 	End Sub
@@ -348,8 +345,7 @@ Partial Friend Class frmMain
 			Console.Beep(4000, 100)
 		Else
 			Dim l_strMsg As String
-			l_strMsg = ""
-			If frmConfig.Language() = "de" Then
+			If frmConfig.Language = "de" Then
 				l_strMsg = "Bitte vermessen Sie zuerst das gewünschte Objekt, indem Sie es bei gedrückter Shift-Taste mit der Maus überfahren!"
 			Else
 				l_strMsg = "Please measure first the object of interest by mousemove with pressed shift key!"
